@@ -7,42 +7,18 @@ Module Module1
     ''' Declare without a character set marshals strings as ANSI, which matches the "A" entry points
     ''' named in the aliases.
     ''' </summary>
-    Public Declare Function CreateProcess Lib "kernel32" Alias "CreateProcessA" (ByVal lpApplicationName As String, ByVal lpCommandLine As String, ByVal lp1 As Integer, ByVal lp2 As Integer, ByVal bInheritHandles As Integer, ByVal dwCreationFlags As Integer, ByRef lpEnvironment As Integer, ByVal lpCurrentDriectory As String, ByRef lpStartupInfo As STARTUPINFO, ByRef lpProcessInformation As PROCESS_INFORMATION) As Integer
-    Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
     Public Declare Function SuspendThread Lib "kernel32" (ByVal hThread As Integer) As Integer
     Public Declare Function ResumeThread Lib "kernel32" (ByVal hThread As Integer) As Integer
     Public Declare Function TerminateProcess Lib "kernel32" (ByVal hProcess As Integer, ByVal uExitCode As Integer) As Integer
-    Public Declare Function WaitForSingleObject Lib "kernel32" (ByVal hHandle As Integer, ByVal dwMilliseconds As Integer) As Integer
-    Public Declare Function GetDriveType Lib "kernel32" Alias "GetDriveTypeA" (ByVal nDrive As String) As Integer
-    Public Declare Function GetDiskFreeSpace Lib "kernel32" Alias "GetDiskFreeSpaceA" (ByVal lpRootPathName As String, ByRef lpSectorsPerCluster As Integer, ByRef lpBytesPerSector As Integer, ByRef lpNumberOfFreeClusters As Integer, ByRef lpTtoalNumberOfClusters As Integer) As Integer
-    Public Declare Function GetModuleFileName Lib "kernel32" Alias "GetModuleFileNameA" (ByVal hModule As Integer, ByVal lpFileName As String, ByVal nSize As Integer) As Integer
     Public Declare Function GetTempFileName Lib "kernel32" Alias "GetTempFileNameA" (ByVal lpszPath As String, ByVal lpPrefixString As String, ByVal wUnique As Integer, ByVal lpTempFileName As String) As Integer
     Public Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Integer, ByVal lpBuffer As String) As Integer
     Public Declare Function sysFilebSetDxfParams Lib "cvflbr32" (ByVal hwnd As Integer, ByVal lpPrmPath As String, ByVal lpPrmFile As String, ByVal mode As Short) As Integer
-    Public Declare Function ExtractPathName Lib "cvrtl32" (ByVal lpcFullPath As String, ByVal lpPathName As String, ByVal cbRetBuf As Short) As Integer
     Public Declare Function sysKrnlGetModulePathName Lib "cvsys32" (ByVal lpszRetBuf As String, ByVal cbRetBuf As Short) As Integer
     Public Declare Function sysKrnlGetDefFilePathName Lib "cvsys32" (ByVal lpszRetBuf As String, ByVal cbRetBuf As Short) As Integer
     Public Declare Function ChangeAngle Lib "dblcalc" (ByVal lpszDegBuf As String, ByVal lpszRadBuf As String) As Integer
 
-    Public Declare Sub DlgOldvState Lib "MDrafCv" (ByVal hwnd As Integer, ByVal bSymb As Boolean)
-    Public Declare Sub DlgDxfParam Lib "MDrafCv" (ByVal hwnd As Integer, <MarshalAs(UnmanagedType.LPTStr)> ByVal prmPath As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal prmFile As String, ByVal bLoad As Boolean)
-    Public Declare Function CheckResource Lib "MDrafCv" () As Boolean
     Public Declare Sub ClearOvLog Lib "MDrafCv" ()
-    Public Declare Sub SetDXFParam Lib "MDrafCv" (<MarshalAs(UnmanagedType.LPTStr)> ByVal cDXFParamPath As String)
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-    Public Declare Function GetPrivateProfileInt Lib "kernel32" Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal nDefault As Integer, ByVal lpFileName As String) As Integer
-    Public Declare Function sentiNetInit Lib "chkNet" (ByVal DevID As Integer, ByRef ns_handle_NET As Integer) As Integer
-    Public Declare Function checkNetSentinelPro Lib "chkNet" (ByRef ns_handle_NET As Integer) As Integer
-    Public Declare Function closeNetSentinelPro Lib "chkNet" (ByRef ns_handle_NET As Integer) As Integer
 
-    Public Declare Function GetVersion Lib "kernel32" () As Integer
-    Public Declare Function FindWindowA Lib "user32" (ByVal cnm As String, ByVal cap As String) As Integer
-    Public Declare Function CvDataMix Lib "MDrafCv" (<MarshalAs(UnmanagedType.LPTStr)> ByVal InputPath As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal OutputPath As String, ByVal mode As Integer, <MarshalAs(UnmanagedType.LPTStr)> ByVal LogPath As String) As Integer
-    Public Declare Function GetDxfPrmPaper Lib "MDrafCv" () As Boolean
-    Public Declare Function GetDxfPrmOldCnv Lib "MDrafCv" () As Boolean
-    Public Declare Function GetDxfLayoutCnt Lib "MDrafCv" (<MarshalAs(UnmanagedType.LPTStr)> ByVal cDxfFilePath As String) As Integer
-    Public Declare Sub GetDxfLayoutName Lib "MDrafCv" (ByVal nPos As Integer, ByVal layout As String)
 
     Public Const OFS_MAXPATHNAME As Short = 128
 
