@@ -317,6 +317,7 @@ Friend Class Form1
             retv = MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "M-Draf データコンバータ")
             If (retv = MsgBoxResult.Yes) Then
                 srcFile = strSrcFile
+                dstFile = CnvFile
                 retv = dispChildForm(1)
                 ' dispChildForm can leave a new full output name in the shared dstFile. It is
                 ' cleared after use so the next file does not inherit it.

@@ -112,7 +112,7 @@ Class Dialogs
     End Sub
 
     Private Sub Answer() Handles ticker.Tick
-        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
             If Not dialog.Modal OrElse Not dialog.Visible Then Continue For
             If dialog.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(MessageText(dialog))
@@ -121,11 +121,22 @@ Class Dialogs
                 Dim choice As String = If(answers.Count > 0 AndAlso TypeOf answers.Peek() Is String, CStr(answers.Dequeue()), buttons(0).Text)
                 buttons.First(Function(b) b.Text = choice).PerformClick()
             ElseIf answers.Count > 0 AndAlso TypeOf answers.Peek() Is Action(Of Form) Then
-                CType(answers.Dequeue(), Action(Of Form))(dialog)
+                dialog.BeginInvoke(answers.Dequeue(), dialog)
             End If
             Exit For
         Next
     End Sub
+
+    ''' <summary>Types a name into Form3 and presses 了解.</summary>
+    Shared Function NewName(name As String) As Action(Of Form)
+        Return Sub(dialog)
+                   CType(dialog, cnvif.Form3).newFileName.Text = name
+                   CType(dialog, cnvif.Form3).Command1.PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Presses 上書き in Form3.</summary>
+    Public Shared ReadOnly Overwrite As Action(Of Form) = Sub(dialog) CType(dialog, cnvif.Form3).Command2.PerformClick()
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ticker.Dispose()

@@ -1,0 +1,64 @@
+''' <summary>J9 to J13: converting selected files, existing targets, subfolders, layouts, parameter file.</summary>
+Public Class ConvertTests
+
+    Private Shared Function Names(folder As String) As String()
+        Return Directory.GetFiles(folder, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(folder.Length + 1)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub J9_SelectedFilesOfTwoTypesAreConverted()
+        Dim user As String = NewUser()
+        Dim source As String = MakeFiles(Path.Combine(user, "src"), "a.MDG", "b.MDG", "c.MDG", "d.DXF")
+        Dim destination As String = Path.Combine(user, "dst")
+        SetFolders(user, source, destination)
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       main.srcFileList.SetSelected(0, True)
+                       main.srcFileList.SetSelected(2, True)
+                       main.DiskSpace.Text = ""
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"a.DXF", "c.DXF"}, Names(destination))
+                       Assert.Equal("drawing a.MDG", File.ReadAllText(Path.Combine(destination, "a.DXF")))
+                       Assert.Equal(2, main.ProcBar.Value)
+                       Assert.Matches("^ \d+ [GM]B$", main.DiskSpace.Text)
+                       main.Combo1.SelectedIndex = 4
+                       main.CmdFlAll.PerformClick()
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"a.DXF", "c.DXF", "d.MDG"}, Names(destination))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J10_ExistingTargetIsRenamedOverwrittenOrSkipped()
+        Dim user As String = NewUser()
+        Dim source As String = MakeFiles(Path.Combine(user, "src"), "a.MDG")
+        Dim destination As String = MakeFiles(Path.Combine(user, "dst"), "a.DXF", "e.DXF")
+        Dim target As String = Path.Combine(destination, "a.DXF")
+        SetFolders(user, source, destination)
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       main.srcFileList.SetSelected(0, True)
+                       Using answers As New Dialogs("Yes", Dialogs.NewName("A.dxf"), Dialogs.NewName("n.TXT"), Dialogs.NewName("n.MDG"), Dialogs.NewName("e.DXF"), Dialogs.NewName("n.DXF"))
+                           main.cnvExec.PerformClick()
+                           Assert.Equal({destination & "\a.DXF は存在します。" & vbCrLf & "ファイルを変換しますか？", "ファイル名が同一です。", "指定された拡張子が正しくありません。", "指定された拡張子が正しくありません。", destination & "\e.DXF は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"}, answers.Messages)
+                       End Using
+                       Assert.Equal("drawing a.MDG", File.ReadAllText(Path.Combine(destination, "n.DXF")))
+                       Assert.Equal("drawing a.DXF", File.ReadAllText(target))
+                       Using answers As New Dialogs("No")
+                           main.cnvExec.PerformClick()
+                       End Using
+                       Assert.Equal("drawing a.DXF", File.ReadAllText(target))
+                       Using answers As New Dialogs("Yes", Dialogs.Overwrite)
+                           main.cnvExec.PerformClick()
+                       End Using
+                       Assert.Equal("drawing a.MDG", File.ReadAllText(target))
+                       File.WriteAllText(target, "old")
+                       main.updateCheck.Checked = True
+                       Using answers As New Dialogs()
+                           main.cnvExec.PerformClick()
+                           Assert.Empty(answers.Messages)
+                       End Using
+                       Assert.Equal("drawing a.MDG", File.ReadAllText(target))
+                   End Sub)
+    End Sub
+End Class
