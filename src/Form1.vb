@@ -618,7 +618,7 @@ exitLoop:
 
         On Error GoTo SystemError
 
-        If (Dir(dirPath, FileAttribute.Directory) <> "") Then
+        If chkDirExist(dirPath) Then
             Exit Sub
         End If
         SetPos = 1
@@ -635,14 +635,14 @@ exitLoop:
         For i = SetPos To Len(dirPath)
             If (Mid(dirPath, i, 1) = "\") Then
                 SubDir = Strings.Left(dirPath, i)
-                If (Dir(SubDir, FileAttribute.Directory) = "") Then
+                If Not chkDirExist(SubDir) Then
                     MkDir(SubDir)
                 End If
                 TopPos = i + 1
             End If
         Next
 
-        If (Dir(dirPath, FileAttribute.Directory) = "") Then
+        If Not chkDirExist(dirPath) Then
             MkDir(dirPath)
         End If
 

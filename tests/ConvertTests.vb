@@ -53,12 +53,36 @@ Public Class ConvertTests
                        End Using
                        Assert.Equal("drawing a.MDG", File.ReadAllText(target))
                        File.WriteAllText(target, "old")
-                       main.updateCheck.Checked = True
+                       Click(main.updateCheck)
                        Using answers As New Dialogs()
                            main.cnvExec.PerformClick()
                            Assert.Empty(answers.Messages)
                        End Using
                        Assert.Equal("drawing a.MDG", File.ReadAllText(target))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J11_EveryMatchingFileBelowTheFolderIsListedAndConvertedIntoMirroredFolders()
+        Dim user As String = NewUser()
+        Dim source As String = MakeFiles(Path.Combine(user, "src"), "a.MDG", "B/x.MDG", "B/C/y.MDG", "D/z.DXF")
+        Dim destination As String = Path.Combine(user, "dst")
+        SetFolders(user, source, destination)
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       Click(main.ChkRelPath)
+                       Assert.Equal({"a.MDG", "./B\x.MDG", "./B/C\y.MDG"}, main.dumFileList.Items.Cast(Of String)())
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"B/C/y.DXF", "B/x.DXF", "a.DXF"}, Names(destination))
+                       Click(main.CheckMkDirAuto)
+                       Directory.Delete(destination, True)
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"a.DXF", "x.DXF", "y.DXF"}, Names(destination))
+                       main.Combo1.SelectedIndex = 5
+                       Using answers As New Dialogs()
+                           main.cnvExec.PerformClick()
+                           Assert.Equal({"変換対象ファイルが見つかりませんでした。変換元フォルダを確認してください。"}, answers.Messages)
+                       End Using
                    End Sub)
     End Sub
 End Class

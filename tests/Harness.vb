@@ -80,6 +80,10 @@ Module Harness
         target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
     End Sub
 
+    Sub Click(target As Control)
+        Raise(target, "OnClick", EventArgs.Empty)
+    End Sub
+
     Sub TypeAndEnter(box As TextBox, text As String)
         box.Text = text
         Raise(box, "OnKeyDown", New KeyEventArgs(Keys.Return))
