@@ -26,7 +26,7 @@ Friend Class Form3
 				Exit Sub
 			End If
 			' In overwrite mode the existence check adds dstLayName to the typed name.
-			fileName = newFileName.Text & dstLayName
+			fileName = dstPath & newFileName.Text & dstLayName
 			If System.IO.File.Exists(fileName) Then
 				dispMsg = fileName & " は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"
 				msgStyle = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")

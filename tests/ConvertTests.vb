@@ -85,4 +85,51 @@ Public Class ConvertTests
                        End Using
                    End Sub)
     End Sub
+
+    Private Shared Function TwoLayouts(folder As String) As String
+        File.WriteAllLines(Path.Combine(folder, "d.DXF"), {"0", "SECTION", "2", "OBJECTS", "0", "LAYOUT", "1", "", "100", "AcDbLayout", "1", "L1", "0", "LAYOUT", "1", "L2", "0", "ENDSEC", "0", "EOF"})
+        Return folder
+    End Function
+
+    <Fact>
+    Public Sub J12_DxfWithTwoLayoutsGivesAnOutputPerLayoutAndAsksBeforeOverwriting()
+        Dim user As String = NewUser()
+        Dim source As String = TwoLayouts(MakeFiles(Path.Combine(user, "src"), "x.DXF"))
+        Dim destination As String = MakeFiles(Path.Combine(user, "dst"), "n_L1.MDG")
+        File.WriteAllText(Path.Combine(user, "paper.pry"), "PAPER=1")
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey(PrmKey).SetValue("UserPrmFilename", user & "\paper.pry")
+        SetFolders(user, source, destination)
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       main.Combo1.SelectedIndex = 4
+                       main.srcFileList.SetSelected(0, True)
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"d_L1.MDG", "d_L2.MDG", "n_L1.MDG"}, Names(destination))
+                       Using answers As New Dialogs("Yes", Dialogs.NewName("d"), Dialogs.NewName("n"), Dialogs.NewName("m"))
+                           main.cnvExec.PerformClick()
+                           Assert.Equal({destination & "\d_L1.MDG は存在します。" & vbCrLf & "ファイルを変換しますか？", "ファイル名が同一です。", destination & "\n_L1.MDG は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"}, answers.Messages)
+                       End Using
+                       Assert.Equal({"d_L1.MDG", "d_L2.MDG", "m_L1.MDG", "m_L2.MDG", "n_L1.MDG"}, Names(destination))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub J13_ChosenParameterFileIsShownAndUsedByTheNextConversion()
+        Dim user As String = NewUser()
+        Dim source As String = TwoLayouts(MakeFiles(Path.Combine(user, "src")))
+        Dim destination As String = Path.Combine(user, "dst")
+        File.WriteAllText(Path.Combine(user, "editprm.prx"), "PAPER=1")
+        SetFolders(user, source, destination)
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       main.Combo1.SelectedIndex = 4
+                       Using answers As New Dialogs(Dialogs.ChooseFile(Path.Combine(user, "editprm.prx")))
+                           main.dxfParam.PerformClick()
+                       End Using
+                       Assert.Equal("一時変換ﾊﾟﾗﾒｰﾀ", main.dispPrmName.Text)
+                       main.srcFileList.SetSelected(0, True)
+                       main.cnvExec.PerformClick()
+                       Assert.Equal({"d_L1.MDG", "d_L2.MDG"}, Names(destination))
+                   End Sub)
+    End Sub
 End Class

@@ -139,6 +139,14 @@ Class Dialogs
                End Sub
     End Function
 
+    ''' <summary>Types the file's full path into the file chooser and presses Open.</summary>
+    Shared Function ChooseFile(fileName As String) As Action(Of Form)
+        Return Sub(dialog)
+                   dialog.Controls.OfType(Of ComboBox)().First(Function(c) Not c.Text.Contains("*")).Text = fileName
+                   dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>Presses 上書き in Form3.</summary>
     Public Shared ReadOnly Overwrite As Action(Of Form) = Sub(dialog) CType(dialog, cnvif.Form3).Command2.PerformClick()
 
