@@ -7,10 +7,15 @@ Public Class StartTests
     Friend Shared Function RunChild(program As String, arguments As String, Optional whileRunning As Action(Of Process) = Nothing) As String
         Dim info As New ProcessStartInfo("mono", """" & program & """ " & arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using child As Process = Process.Start(info)
-            If whileRunning IsNot Nothing Then whileRunning(child)
-            Dim output As String = child.StandardOutput.ReadToEnd()
-            Assert.True(child.WaitForExit(60000), "the program did not end")
-            Return output
+            Dim ended As Boolean
+            Try
+                If whileRunning IsNot Nothing Then whileRunning(child)
+                ended = child.WaitForExit(60000)
+            Finally
+                If Not child.HasExited Then child.Kill()
+            End Try
+            Assert.True(ended, "the program did not end")
+            Return child.StandardOutput.ReadToEnd()
         End Using
     End Function
 
@@ -28,11 +33,15 @@ Public Class StartTests
         Dim user As String = NewUser()
         Dim window As String = ""
         RunChild(Path.Combine(Bin, "cnvif.exe"), "", Sub(child)
-                                                         window = XdoTool("search --sync --name ""M-Draf Spirit 2013""")
+                                                         For second As Integer = 1 To 60
+                                                             window = XdoTool("search --name ""M-Draf Spirit 2013""")
+                                                             If window <> "" Then Exit For
+                                                             Threading.Thread.Sleep(1000)
+                                                         Next
+                                                         Assert.NotEqual("", window)
                                                          Assert.False(child.HasExited)
                                                          XdoTool("key --window " & window & " Return")
                                                      End Sub)
-        Assert.NotEqual("", window)
         Assert.False(Directory.Exists(HomeDir(user)), "the program went on past the licence check")
     End Sub
 
