@@ -25,7 +25,7 @@ Friend Class Form3
 				msgStyle = MsgBox("ファイル名が同一です。" & vbNullString, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 				Exit Sub
 			End If
-			' In overwrite mode the existence check adds dstLayName to the typed name.
+			' In overwrite mode the existence check looks in dstPath for the typed name with dstLayName added.
 			fileName = dstPath & newFileName.Text & dstLayName
 			If System.IO.File.Exists(fileName) Then
 				dispMsg = fileName & " は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"

@@ -146,10 +146,6 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
                 mValue = Left(text & Space(mLength), mLength)
             End Set
         End Property
-
-        Public Overrides Function ToString() As String
-            Return mValue
-        End Function
     End Class
 
     Public Module Support

@@ -1,7 +1,6 @@
 ' Stand-in for the Windows API entries (kernel32, user32) that cnvif calls, which are not to be had
 ' here: each does the Windows work that its callers rely on, on this machine's files and processes.
 Imports System.IO
-Imports System.Text
 
 Namespace Global
 
