@@ -29,6 +29,27 @@ Public Class ConvertTests
     End Sub
 
     <Fact>
+    Public Sub J9_UnusableDestinationAndVanishedSourceGiveTheirMessages()
+        Dim user As String = NewUser()
+        Dim source As String = MakeFiles(Path.Combine(user, "src"), "a.MDG")
+        MakeFiles(user, "blocked")
+        SetFolders(user, source, Path.Combine(user, "blocked"))
+        OnUiThread(Sub()
+                       Dim main As cnvif.Form1 = StartForm1()
+                       main.srcFileList.SetSelected(0, True)
+                       Using answers As New Dialogs()
+                           main.cnvExec.PerformClick()
+                           Assert.StartsWith("変換先ファイルまたはドライブが書込み禁止、または使用中です。", answers.Messages.Single())
+                       End Using
+                       File.Delete(Path.Combine(source, "a.MDG"))
+                       Using answers As New Dialogs()
+                           main.cnvExec.PerformClick()
+                           Assert.Equal({"a.MDG は存在しません。"}, answers.Messages)
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J10_ExistingTargetIsRenamedOverwrittenOrSkipped()
         Dim user As String = NewUser()
         Dim source As String = MakeFiles(Path.Combine(user, "src"), "a.MDG")
