@@ -55,15 +55,14 @@ Namespace Global
             End If
             Dim line As String = lpKeyName & "=" & lpString
             Dim i As Integer = section + 1
-            Do While i < lines.Count AndAlso Not lines(i).Trim().StartsWith("[")
-                If KeyOf(lines(i)) IsNot Nothing AndAlso String.Equals(KeyOf(lines(i)), lpKeyName, StringComparison.OrdinalIgnoreCase) Then
-                    lines(i) = line
-                    File.WriteAllLines(lpFileName, lines)
-                    Return 1
-                End If
+            Do While i < lines.Count AndAlso Not lines(i).Trim().StartsWith("[") AndAlso Not String.Equals(KeyOf(lines(i)), lpKeyName, StringComparison.OrdinalIgnoreCase)
                 i += 1
             Loop
-            lines.Insert(i, line)
+            If i < lines.Count AndAlso String.Equals(KeyOf(lines(i)), lpKeyName, StringComparison.OrdinalIgnoreCase) Then
+                lines(i) = line
+            Else
+                lines.Insert(i, line)
+            End If
             File.WriteAllLines(lpFileName, lines)
             Return 1
         End Function
