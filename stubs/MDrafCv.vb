@@ -90,8 +90,8 @@ Namespace Global
             OutputPath = Path.GetFullPath(OutputPath)
             Dim outputs As New List(Of String)
             Dim sourceType As String = Path.GetExtension(InputPath).ToUpperInvariant()
-            Dim layouts As List(Of String) = ReadLayoutNames(InputPath)
-            If paperOutput AndAlso Not oldConversion AndAlso (sourceType = ".DXF" OrElse sourceType = ".DWG") AndAlso layouts.Count > 1 Then
+            Dim layouts As List(Of String) = If(paperOutput AndAlso Not oldConversion AndAlso (sourceType = ".DXF" OrElse sourceType = ".DWG"), ReadLayoutNames(InputPath), New List(Of String))
+            If layouts.Count > 1 Then
                 For Each layout As String In layouts
                     outputs.Add(Path.Combine(Path.GetDirectoryName(OutputPath), Path.GetFileNameWithoutExtension(OutputPath) & "_" & layout & Path.GetExtension(OutputPath)))
                 Next
