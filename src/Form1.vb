@@ -1517,7 +1517,7 @@ SystemError:
         Dim FlLen As Short
         Dim srcPath As String
         FlLen = CType(Me.srcFileList.SelectedIndex, Short)
-        srcFileName.Text = Me.srcFileList.Items(FlLen)
+        If FlLen >= 0 Then srcFileName.Text = Me.srcFileList.Items(FlLen)
 
         If (Me.srcFileList.Items.Count > 0) Then
             Me.cnvExec.Enabled = True

@@ -52,6 +52,8 @@ Public Class ChoiceTests
                        main.srcFileList.SetSelected(1, True)
                        Assert.Equal("b.MDG", main.srcFileName.Text)
                        Assert.True(main.cnvExec.Enabled)
+                       main.srcFileList.SetSelected(1, False)
+                       Assert.Equal("b.MDG", main.srcFileName.Text)
                        main.CmdFlAll.PerformClick()
                        Assert.Equal(3, main.srcFileList.SelectedItems.Count)
                    End Sub)
