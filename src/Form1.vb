@@ -538,9 +538,9 @@ CnvDataError:
 
             strExecute = strExecute & " """ & pHomeDir & """"
             StrRes = CreateProcess(sNULL, strExecute, 0, 0, 1, 0, sNULL, sNULL, StartUp, ProssIF)
-            ' In VB.NET, &HFFFF is 65535, so this waits at most about 65.5 seconds. The result is
-            ' not checked, and the handles are closed either way.
-            StrRes = WaitForSingleObject(ProssIF.hProcess, &HFFFF)
+            ' Waits until PIW2MDG.EXE ends. The result is not checked, and the handles are closed
+            ' either way.
+            StrRes = WaitForSingleObject(ProssIF.hProcess, INFINITE)
             StrRes = CloseHandle(ProssIF.hThread)
             StrRes = CloseHandle(ProssIF.hProcess)
 

@@ -55,7 +55,7 @@ Module Module1
 
     Public Const CREATE_SUSPENDED = 4    '起動時に一旦スレッドの実行を中断する
 
-    Public Const INFINITE = &HFFFF    '無限
+    Public Const INFINITE = &HFFFFFFFF    '無限
 
     ''' <summary>
     ''' These are module-level values shared by the forms, and each starts as an empty string.
