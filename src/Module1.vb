@@ -293,6 +293,8 @@ Module Module1
         cEndChr = Right(cEnvPath, 1)
         If cEndChr <> "\" Then
             GetModulePath = cEnvPath & "\"
+        Else
+            GetModulePath = cEnvPath
         End If
     End Function
     Public Function NullDelChr(ByRef Nulltext As String) As String
