@@ -285,7 +285,7 @@ Friend Class Form1
                     ' True.
                     If System.IO.File.Exists(DstFilePath) Then
                         Msg = DstFilePath & " は存在します。" & vbCrLf & "ファイルを変換しますか？"
-                        retv = MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "M-Draf データコンバータ")
+                        retv = MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "M-Draf データコンバータ")
                         If (retv = MsgBoxResult.Yes) Then
                             srcFile = strSrcFile
                             dstLayName = "_" & layName & System.IO.Path.GetExtension(CnvFile)
@@ -314,7 +314,7 @@ Friend Class Form1
             FileClose(1)
 
             Msg = strDstPath & CnvFile & " は存在します。" & vbCrLf & "ファイルを変換しますか？"
-            retv = MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "M-Draf データコンバータ")
+            retv = MsgBox(Msg, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "M-Draf データコンバータ")
             If (retv = MsgBoxResult.Yes) Then
                 srcFile = strSrcFile
                 dstFile = CnvFile
@@ -847,8 +847,8 @@ SystemError:
 			logStr = pHomeDir & "\convert.log"
             Try
                 ' StreamReader honours a byte-order mark, so the UTF-16 log written by ConvertFile
-                ' is read correctly despite the UTF-8 argument.
-                Fl = New System.IO.StreamReader(logStr, System.Text.Encoding.GetEncoding("UTF-8"))
+                ' is read correctly; a log without a mark is read as Shift-JIS.
+                Fl = New System.IO.StreamReader(logStr, System.Text.Encoding.GetEncoding("SJIS"))
                 FileText = Fl.ReadToEnd()
                 Fl.Close()
                 Form5.logDisplay.Text = FileText
@@ -1594,7 +1594,7 @@ SystemError:
         Dim FileText As String
         Try
             Dim Fl As System.IO.StreamReader
-            Fl = New System.IO.StreamReader(logStr, System.Text.Encoding.GetEncoding("UTF-8"))
+            Fl = New System.IO.StreamReader(logStr, System.Text.Encoding.GetEncoding("SJIS"))
 
             FileText = Fl.ReadToEnd()
             Fl.Close()

@@ -497,12 +497,12 @@ LError:
         If chk = False Then
             checkAndMakeDir(newPath)
         End If
-        chk = chkDirExist(newPath)
         If nOS > 5 Then
             newPath = newPath + "\Local"
         Else
             newPath = newPath + "\Application Data"
         End If
+        chk = chkDirExist(newPath)
         If chk = False Then
             checkAndMakeDir(newPath)
         End If
