@@ -47,7 +47,10 @@ Module Harness
         Return folder
     End Function
 
-    ''' <summary>Runs the work on a new STA thread, whose default form instances are new, then disposes its forms.</summary>
+    ''' <summary>
+    ''' Runs the work on a new STA thread, whose default form instances are new, then disposes its forms.
+    ''' A thread that has not finished in two minutes (a dialog that no one answers) fails the test.
+    ''' </summary>
     Sub OnUiThread(work As Action)
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
@@ -62,8 +65,11 @@ Module Harness
                                  End Try
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
         ui.Start()
-        ui.Join()
+        If Not ui.Join(TimeSpan.FromMinutes(2)) Then
+            Throw New TimeoutException("the forms did not finish; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name)))
+        End If
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
