@@ -22,9 +22,9 @@ Public Class StartTests
     Private Shared Function XdoTool(arguments As String) As String
         Dim info As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using tool As Process = Process.Start(info)
-            Dim output As Task(Of String) = tool.StandardOutput.ReadToEndAsync()
-            If Not tool.WaitForExit(10000) Then tool.Kill()
-            Return output.Result.Trim()
+            Dim output As String = tool.StandardOutput.ReadToEnd()
+            tool.WaitForExit()
+            Return output.Trim()
         End Using
     End Function
 
