@@ -537,12 +537,12 @@ CnvDataError:
             End With
 
             strExecute = strExecute & " """ & pHomeDir & """"
-            StrRes = CreateProcess(sNULL, strExecute, 0, 0, 1, 0, sNULL, sNULL, StartUp, ProssIF)
+            StrRes = CreateProcess(sNULL, strExecute, 0, 0, 1, 0, sNULL, sNULL, StartUp, ProcessInfo)
             ' Waits until PIW2MDG.EXE ends. The result is not checked, and the handles are closed
             ' either way.
-            StrRes = WaitForSingleObject(ProssIF.hProcess, INFINITE)
-            StrRes = CloseHandle(ProssIF.hThread)
-            StrRes = CloseHandle(ProssIF.hProcess)
+            StrRes = WaitForSingleObject(ProcessInfo.hProcess, INFINITE)
+            StrRes = CloseHandle(ProcessInfo.hThread)
+            StrRes = CloseHandle(ProcessInfo.hProcess)
 
             Me.DiskSpace.Text = getFreeSpaceStr(dstDirPath.Text)
 

@@ -68,7 +68,7 @@ Module Module1
         Dim hProcess As Integer   '新しいプロセスのハンドル
         Dim hThread As Integer    '新しいスレッドのハンドル
         Dim dwProcessId As Integer    'プロセスID
-        Dim dwThreadld As Integer     'スレッドID
+        Dim dwThreadId As Integer     'スレッドID
     End Structure
 
     Public Structure STARTUPINFO
@@ -93,7 +93,7 @@ Module Module1
     End Structure
 
     Public StartUp As STARTUPINFO
-    Public ProssIF As PROCESS_INFORMATION
+    Public ProcessInfo As PROCESS_INFORMATION
     Public sNULL As String
     Public Const DRIVE_REMOVABLE As Short = 2
     Public Const DRIVE_FIXED As Short = 3
@@ -110,13 +110,13 @@ Module Module1
     Public Function DispErrorMsg() As Object
         Dim st As String
         Dim msgStyle As Integer
-        Dim msgTital As String
+        Dim msgTitle As String
         Dim mRet As Integer
 
         st = "指定された拡張子が正しくありません。"
         msgStyle = vbExclamation
-        msgTital = "M-Draf データコンバータ"
-        mRet = MsgBox(st, msgStyle, msgTital)
+        msgTitle = "M-Draf データコンバータ"
+        mRet = MsgBox(st, msgStyle, msgTitle)
     End Function
     '-------------------------------------------------------------------------------------------------
     '   機能　指定パス名から種類を判定する。
@@ -240,7 +240,7 @@ Module Module1
         Dim lpBytesPerSector As Integer
         Dim lpNumberOfFreeClusters As Integer
         Dim lpSectorsPerCluster As Integer
-        Dim lpTtoalNumberOfClusters As Integer
+        Dim lpTotalNumberOfClusters As Integer
         Dim ret As Integer
         Dim frSizeD As Double
         Dim frSizeI As Double
@@ -252,11 +252,11 @@ Module Module1
 
         ' The first call uses the string as given. If it fails, the call is retried with the first
         ' three characters, a root such as "C:\".
-        ret = GetDiskFreeSpace(wkDrv, lpSectorsPerCluster, lpBytesPerSector, lpNumberOfFreeClusters, lpTtoalNumberOfClusters)
+        ret = GetDiskFreeSpace(wkDrv, lpSectorsPerCluster, lpBytesPerSector, lpNumberOfFreeClusters, lpTotalNumberOfClusters)
         If ret = 0 Then
             Dim tmpStr As String
             tmpStr = Left(wkDrv, 3)
-            ret = GetDiskFreeSpace(tmpStr, lpSectorsPerCluster, lpBytesPerSector, lpNumberOfFreeClusters, lpTtoalNumberOfClusters)
+            ret = GetDiskFreeSpace(tmpStr, lpSectorsPerCluster, lpBytesPerSector, lpNumberOfFreeClusters, lpTotalNumberOfClusters)
         End If
 
         ' The counts are copied to Double before multiplying because the byte total can exceed the
@@ -416,7 +416,7 @@ Module Module1
         Dim totalLen As String
         Dim crDir As String
         Dim msgStyle As Integer
-        Dim msgTital As String
+        Dim msgTitle As String
         Dim chkDirRet As Boolean
         Dim msg As String  '確認用メッセージ
         Dim ResCode As Integer
@@ -440,8 +440,8 @@ Module Module1
                 If Right(crDir, 1) = ":" Then   'M-Fileから呼ばれたとき(M-Fileはカレントディレクトリ移動でCD C:\のようにしている)、この場所はでない
                     msg = "ドライブ名異常「" & strTheDir & "」"
                     msgStyle = vbOKOnly + vbExclamation
-                    msgTital = "M-Draf データコンバータ"
-                    ResCode = MsgBox(msg, msgStyle, msgTital)
+                    msgTitle = "M-Draf データコンバータ"
+                    ResCode = MsgBox(msg, msgStyle, msgTitle)
                     Return (False)
                 End If
                 ' If MkDir fails, the function returns False, but levels created on earlier passes

@@ -93,7 +93,7 @@ Namespace Global
         End Function
 
         ''' <summary>Free and total space of the file system that holds the folder, in clusters that fit an Integer.</summary>
-        Public Function GetDiskFreeSpace(lpRootPathName As String, ByRef lpSectorsPerCluster As Integer, ByRef lpBytesPerSector As Integer, ByRef lpNumberOfFreeClusters As Integer, ByRef lpTtoalNumberOfClusters As Integer) As Integer
+        Public Function GetDiskFreeSpace(lpRootPathName As String, ByRef lpSectorsPerCluster As Integer, ByRef lpBytesPerSector As Integer, ByRef lpNumberOfFreeClusters As Integer, ByRef lpTotalNumberOfClusters As Integer) As Integer
             If String.IsNullOrEmpty(lpRootPathName) OrElse Not Directory.Exists(lpRootPathName) Then Return 0
             Dim full As String = Path.GetFullPath(lpRootPathName)
             Dim holder As DriveInfo = Nothing
@@ -107,7 +107,7 @@ Namespace Global
                 lpSectorsPerCluster *= 2
             Loop
             lpNumberOfFreeClusters = CInt(holder.AvailableFreeSpace \ (lpBytesPerSector * CLng(lpSectorsPerCluster)))
-            lpTtoalNumberOfClusters = CInt(holder.TotalSize \ (lpBytesPerSector * CLng(lpSectorsPerCluster)))
+            lpTotalNumberOfClusters = CInt(holder.TotalSize \ (lpBytesPerSector * CLng(lpSectorsPerCluster)))
             Return 1
         End Function
 
@@ -129,7 +129,7 @@ Namespace Global
         ''' Starts the program named by the first, quoted part of the command line with the rest as its
         ''' arguments, and hands back handles of the process for WaitForSingleObject and CloseHandle.
         ''' </summary>
-        Public Function CreateProcess(lpApplicationName As String, lpCommandLine As String, lp1 As Integer, lp2 As Integer, bInheritHandles As Integer, dwCreationFlags As Integer, ByRef lpEnvironment As Integer, lpCurrentDriectory As String, ByRef lpStartupInfo As Object, ByRef lpProcessInformation As Object) As Integer
+        Public Function CreateProcess(lpApplicationName As String, lpCommandLine As String, lp1 As Integer, lp2 As Integer, bInheritHandles As Integer, dwCreationFlags As Integer, ByRef lpEnvironment As Integer, lpCurrentDirectory As String, ByRef lpStartupInfo As Object, ByRef lpProcessInformation As Object) As Integer
             Dim commandLine As String = lpCommandLine.Trim()
             Dim programEnd As Integer = If(commandLine.StartsWith(""""), commandLine.IndexOf(""""c, 1), commandLine.IndexOf(" "c))
             If programEnd < 0 Then programEnd = commandLine.Length
@@ -147,7 +147,7 @@ Namespace Global
             lpProcessInformation.hProcess = lastHandle
             lpProcessInformation.hThread = lastHandle + 1
             lpProcessInformation.dwProcessId = started.Id
-            lpProcessInformation.dwThreadld = started.Id
+            lpProcessInformation.dwThreadId = started.Id
             Return 1
         End Function
 
