@@ -9,7 +9,7 @@ Module FolderSelect
 	''' <summary>
 	''' Evaluates to &amp;H400 + 103 = 1127.
 	''' </summary>
-	Private Const BFFM_SETSELECTION As Decimal = WM_USER + 103
+	Private Const BFFM_SETSELECTION As Integer = WM_USER + 103
 	Private Const BFFM_INITIALIZED As Short = 1
 
 
@@ -19,12 +19,12 @@ Module FolderSelect
 		Public lpStr As String
 		Public lpCStr As String
 		Public uFlags As Integer
-		Public bffCallBack As test_Delegate
+		Public bffCallBack As BrowseCallbackDelegate
 		Public lParam As Integer
 		Public iImage As Integer
 	End Structure
 
-	Public Delegate Function test_Delegate(ByVal hwnd As Integer, ByVal uMsg As Integer, ByVal lParam As Integer, ByVal lpData As Integer) As Integer
+	Public Delegate Function BrowseCallbackDelegate(ByVal hwnd As Integer, ByVal uMsg As Integer, ByVal lParam As Integer, ByVal lpData As Integer) As Integer
 
 	Public Const GWL_WNDPROC As Short = - 4
 	Public Const GWL_USERDATA As Short = - 21
@@ -34,7 +34,7 @@ Module FolderSelect
 	Private Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (ByVal hwnd As Integer, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
 	Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Integer) As Integer
 
-	Private m_Delegate As test_Delegate
+	Private m_Delegate As BrowseCallbackDelegate
 
 	'現在選択されているフォルダーの完全パス
 	Public FolderPath As String
