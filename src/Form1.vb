@@ -529,11 +529,10 @@ CnvDataError:
 
             System.Windows.Forms.Application.DoEvents()
 
-            ' 65 is STARTF_USESHOWWINDOW (1) plus STARTF_FORCEOFFFEEDBACK (64); 8 is SW_SHOWNA.
             With StartUp
                 .cb = Len(StartUp)
-                .dwFlags = 65
-                .wShowWindow = 8
+                .dwFlags = STARTF_USESHOWWINDOW Or STARTF_FORCEONFEEDBACK
+                .wShowWindow = SW_SHOWNA
             End With
 
             strExecute = strExecute & " """ & pHomeDir & """"
@@ -1301,7 +1300,7 @@ exitCriticalProtect:
         ' From here to the end of Load, failing statements are skipped silently.
         On Error Resume Next
         vbGetVersion(kndId, majV)
-        If kndId >= 4 Then  'OS_WINNT40(4)
+        If kndId >= OS_WINNT40 Then
             'NT4.0 以降は、ロカールユーザフォルダに設定ファイルを書き込む
 
             Dim smode As Integer = 0
