@@ -225,7 +225,7 @@ Friend Class Form1
 
         Dim dataCnvExec As Boolean
         Dim outMode As Integer
-        Dim LogBuff As String
+        Dim strSrcFullPath As String
 
         Dim spObj As Object
         Dim actDoc As Object
@@ -342,15 +342,13 @@ Friend Class Form1
         End If
 
 ExecConvert:
-        LogBuff = ""
+        strSrcFullPath = ""
         tmpCnvFile = ""
-        ' From here on, LogBuff holds the full source path, and both conversion routes read it as
-        ' their input.
-        LogBuff = strSrcPath & strSrcFile
+        strSrcFullPath = strSrcPath & strSrcFile
         If (dataCnvExec) Then
-            strCnvCmd = strExecute & Chr(34) & LogBuff & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34) & " " & Chr(34) & dxfParamPath & dxfParamFile & Chr(34) & " " & Chr(34) & Str(refCheck.CheckState) & Chr(34)
+            strCnvCmd = strExecute & Chr(34) & strSrcFullPath & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34) & " " & Chr(34) & dxfParamPath & dxfParamFile & Chr(34) & " " & Chr(34) & Str(refCheck.CheckState) & Chr(34)
         Else
-            strCnvCmd = strExecute & Chr(34) & LogBuff & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34)
+            strCnvCmd = strExecute & Chr(34) & strSrcFullPath & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34)
             If ((strVer = "MDG" Or strVer = "PIW") And Cnv = False) Then
                 Cnv = True
             End If
@@ -370,7 +368,7 @@ ExecConvert:
 
             spObj.Visible = False
             spObj.Enable = True
-            spObj.OpenFile(LogBuff)
+            spObj.OpenFile(strSrcFullPath)
             actDoc = spObj.ActiveDocument
 
             retv = actDoc.SavePic(strDstPath & CnvFile, objSavePicPos, False)
@@ -427,9 +425,9 @@ ExecConvert:
             ' does not stop the batch. res is not checked.
             On Error GoTo CnvDataError
             If (Me.logCheck.Checked = False) Then
-                res = CvDataMix(LogBuff, strDstPath & CnvFile, outMode, "")
+                res = CvDataMix(strSrcFullPath, strDstPath & CnvFile, outMode, "")
             Else
-                res = CvDataMix(LogBuff, strDstPath & CnvFile, outMode, pHomeDir)
+                res = CvDataMix(strSrcFullPath, strDstPath & CnvFile, outMode, pHomeDir)
             End If
 
         End If
@@ -1513,10 +1511,10 @@ SystemError:
 
     End Sub
     Private Sub srcFileList_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles srcFileList.SelectedIndexChanged
-        Dim FlLen As Short
+        Dim FlIndex As Short
         Dim srcPath As String
-        FlLen = CType(Me.srcFileList.SelectedIndex, Short)
-        If FlLen >= 0 Then srcFileName.Text = Me.srcFileList.Items(FlLen)
+        FlIndex = CType(Me.srcFileList.SelectedIndex, Short)
+        If FlIndex >= 0 Then srcFileName.Text = Me.srcFileList.Items(FlIndex)
 
         If (Me.srcFileList.Items.Count > 0) Then
             Me.cnvExec.Enabled = True
