@@ -259,7 +259,7 @@ Friend Class Form1
         On Error GoTo SystemError
 
         If (Me.Combo1.SelectedIndex <> 3) Then
-            SetDXFParam((dxfParamPath & dxfParamFile))
+            SetDXFParam(dxfParamPath & dxfParamFile)
         End If
 
         ' The layout split applies only to a DXF/DWG source with forced overwrite off.
@@ -342,8 +342,6 @@ Friend Class Form1
         End If
 
 ExecConvert:
-        strSrcFullPath = ""
-        tmpCnvFile = ""
         strSrcFullPath = strSrcPath & strSrcFile
         If (dataCnvExec) Then
             strCnvCmd = strExecute & Chr(34) & strSrcFullPath & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34) & " " & Chr(34) & dxfParamPath & dxfParamFile & Chr(34) & " " & Chr(34) & Str(refCheck.CheckState) & Chr(34)
@@ -386,7 +384,6 @@ ExecConvert:
             ' Only this route writes convert.log here. The CvDataMix route gets pHomeDir instead
             ' when logging is on. Success is judged solely by whether the destination file exists.
             If Me.logCheck.Checked = True Then
-                LogFile = New String((Chr(0)), 260)
                 LogFile = pHomeDir & "\"
                 LogFile = LogFile & "convert.log"
                 If ((Dir(strDstPath & CnvFile, 0) <> "")) Then
@@ -967,7 +964,7 @@ SystemError:
 
         ' Keeps the text before the first Chr(0) that the dialog wrote into the buffer.
         If InStr(dxfprmpath, Chr(0)) > 0 Then
-            dxfParamPath = Strings.Left(dxfprmpath, InStr(dxfprmpath, Chr(0)) - 1) & ""
+            dxfParamPath = Strings.Left(dxfprmpath, InStr(dxfprmpath, Chr(0)) - 1)
         End If
         ' ConvertFile joins dxfParamPath and dxfParamFile directly, so the path needs its trailing
         ' backslash.
@@ -975,7 +972,7 @@ SystemError:
             dxfParamPath = dxfParamPath & "\"
         End If
         If InStr(dxfprmname, Chr(0)) > 0 Then
-            dxfParamFile = Strings.Left(dxfprmname, InStr(dxfprmname, Chr(0)) - 1) & ""
+            dxfParamFile = Strings.Left(dxfprmname, InStr(dxfprmname, Chr(0)) - 1)
         End If
         ' A name shorter than 5 characters counts as no selection, and the displayed name is kept.
         If Len(dxfParamFile) >= 5 Then
@@ -1310,8 +1307,8 @@ exitCriticalProtect:
 
         strWork = pHomeDir
         ' cnvif.INI stores the position in twips, 100 when the key is missing.
-        Me.Left = VB6.TwipsToPixelsX(CType(GetPrivateProfileInt("SYSTEM", "LEFT", 100, pHomeDir & "\cnvif.INI"), Double))
-        Me.Top = VB6.TwipsToPixelsY(CType(GetPrivateProfileInt("SYSTEM", "TOP", 100, pHomeDir & "\cnvif.INI"), Double))
+        Me.Left = VB6.TwipsToPixelsX(GetPrivateProfileInt("SYSTEM", "LEFT", 100, pHomeDir & "\cnvif.INI"))
+        Me.Top = VB6.TwipsToPixelsY(GetPrivateProfileInt("SYSTEM", "TOP", 100, pHomeDir & "\cnvif.INI"))
 
         strBuff = ""
         BuffW.Value = ""
@@ -1410,8 +1407,8 @@ LoadDxfPrmFilePath:
         ' minimized one.
         Me.WindowState = System.Windows.Forms.FormWindowState.Normal
 
-        PosX = VB6.PixelsToTwipsX(CType(Me.Left, Double))
-        PosY = VB6.PixelsToTwipsY(CType(Me.Top, Double))
+        PosX = VB6.PixelsToTwipsX(Me.Left)
+        PosY = VB6.PixelsToTwipsY(Me.Top)
         BuffW.Value = VB6.Format(PosX)
         BuffH.Value = VB6.Format(PosY)
         WritePrivateProfileString("SYSTEM", "LEFT", Trim(BuffW.Value), pHomeDir & "\cnvif.INI")
@@ -1442,7 +1439,6 @@ LoadDxfPrmFilePath:
         Msg = "変換履歴ファイルを削除します。" & Chr(13) & "この操作を実行すると変換履歴の内容は全て削除されます。" & Chr(13) & "よろしいですか？"
         usrSel = MsgBox(Msg, MsgBoxStyle.Question + MsgBoxStyle.YesNo, "M-Draf データコンバータ")
         If usrSel = MsgBoxResult.Yes Then
-            delFile = New String(Chr(0), 260)
             delFile = pHomeDir & "\"
             delFile = delFile & "convert.log"
             ' A missing log file is not reported.
@@ -1513,7 +1509,7 @@ SystemError:
     Private Sub srcFileList_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles srcFileList.SelectedIndexChanged
         Dim FlIndex As Short
         Dim srcPath As String
-        FlIndex = CType(Me.srcFileList.SelectedIndex, Short)
+        FlIndex = Me.srcFileList.SelectedIndex
         If FlIndex >= 0 Then srcFileName.Text = Me.srcFileList.Items(FlIndex)
 
         If (Me.srcFileList.Items.Count > 0) Then

@@ -34,7 +34,7 @@ Friend Class Form3
 			End If
 			dstFile = newFileName.Text
 		Else
-			fileName = CheckExtType((newFileName.Text))
+			fileName = CheckExtType(newFileName.Text)
 			If fileName = "" Then
 				msgStyle = DispErrorMsg
 				Exit Sub
