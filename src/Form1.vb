@@ -221,7 +221,7 @@ Friend Class Form1
         Dim StrOutFile As String
         Dim CnvFile As String
         Dim tmpCnvFile As String
-        Dim strVer As String
+        Dim strExtType As String
 
         Dim dataCnvExec As Boolean
         Dim outMode As Integer
@@ -237,15 +237,15 @@ Friend Class Form1
         ' CnvFile keeps the name up to and including the dot and adds the extension from
         ' CheckExtType. If that returns "DXF", "plan.MDG" becomes "plan.DXF".
         CnvFile = Strings.Left(strSrcFile, InStrRev(strSrcFile, ".")) ' "コンバート前のファイル
-        strVer = CheckExtType(strSrcFile)
-        CnvFile = CnvFile & strVer
-        ' strVer now holds the source extension in upper case; only the last three characters are
-        ' compared.
-        strVer = Strings.Right(strSrcFile, 3)
-        strVer = StrConv(strVer, vbUpperCase)
+        strExtType = CheckExtType(strSrcFile)
+        CnvFile = CnvFile & strExtType
+        ' strExtType now holds the source extension in upper case; only the last three characters
+        ' are compared.
+        strExtType = Strings.Right(strSrcFile, 3)
+        strExtType = StrConv(strExtType, vbUpperCase)
         tmpCnvFile = Strings.Right(CnvFile, 3)
         tmpCnvFile = StrConv(tmpCnvFile, vbUpperCase)
-        If ((strVer = "DXF") Or (strVer = "DWG")) Then
+        If ((strExtType = "DXF") Or (strExtType = "DWG")) Then
             dataCnvExec = True
         ElseIf (tmpCnvFile = "DXF") Or (tmpCnvFile = "DWG") Then 'SYD->SYWコンバート出力が通常と逆になるため追記
             dataCnvExec = True
@@ -265,7 +265,7 @@ Friend Class Form1
         ' The layout split applies only to a DXF/DWG source with forced overwrite off.
         ' GetDxfPrmPaper and GetDxfPrmOldCnv read the parameters that SetDXFParam just loaded, so
         ' that call must stay before this test.
-        If ((strVer = "DXF") Or (strVer = "DWG")) And Me.updateCheck.Checked = False And GetDxfPrmPaper() And GetDxfPrmOldCnv() = False Then
+        If ((strExtType = "DXF") Or (strExtType = "DWG")) And Me.updateCheck.Checked = False And GetDxfPrmPaper() And GetDxfPrmOldCnv() = False Then
             Dim layCnt As Integer = GetDxfLayoutCnt(strSrcPath & strSrcFile)
             If layCnt > 1 Then
                 Dim DstFilePath As String = ""
@@ -347,7 +347,7 @@ ExecConvert:
             strCnvCmd = strExecute & Chr(34) & strSrcFullPath & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34) & " " & Chr(34) & dxfParamPath & dxfParamFile & Chr(34) & " " & Chr(34) & Str(refCheck.CheckState) & Chr(34)
         Else
             strCnvCmd = strExecute & Chr(34) & strSrcFullPath & Chr(34) & " " & Chr(34) & strDstPath & CnvFile & Chr(34)
-            If ((strVer = "MDG" Or strVer = "PIW") And Cnv = False) Then
+            If ((strExtType = "MDG" Or strExtType = "PIW") And Cnv = False) Then
                 Cnv = True
             End If
         End If
@@ -460,7 +460,7 @@ CnvDataError:
         Dim lastChar As String
         Dim srcPath As String
         Dim StrRes As Integer
-        Dim strVer As String
+        Dim strExtType As String
         Dim Cnv As Boolean
 
         cnvExec.Enabled = False
@@ -728,7 +728,7 @@ SystemError:
         Dim lastChar As String
         Dim srcPath As String
         Dim dstPath As String
-        Dim FolderCnt As Integer
+        Dim FileCnt As Integer
 
         'パス設定
         lastChar = Strings.Right(Me.srcFileList.Path, 1)
@@ -745,10 +745,10 @@ SystemError:
             dstPath = Me.dstDirPath.Text & "\"
         End If
 
-        FolderCnt = GetTargetFileCnt(srcPath, srcFileList.Pattern)
+        FileCnt = GetTargetFileCnt(srcPath, srcFileList.Pattern)
 
-        If FolderCnt > 0 Then
-            Me.ProcBar.Max = FolderCnt
+        If FileCnt > 0 Then
+            Me.ProcBar.Max = FileCnt
             Me.cnvExec.Enabled = False
             Me.ProcBar.Visible = True
             Me.ProcBar.Value = 0
@@ -800,19 +800,19 @@ SystemError:
 
     Private Sub cnvExec_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cnvExec.Click
 
-        Dim FlInt As Integer
+        Dim wndHandle As Integer
         Dim Msg As String
         Dim logStr As String
         Dim FileText As String
         Dim Fl As System.IO.StreamReader
 
 
-        FlInt = FindWindowA("MDSpt04MainClass", vbNullString)
-        If FlInt = 0 Then
-            FlInt = FindWindowA("MDSpt04MainClassOLE", vbNullString)
+        wndHandle = FindWindowA("MDSpt04MainClass", vbNullString)
+        If wndHandle = 0 Then
+            wndHandle = FindWindowA("MDSpt04MainClassOLE", vbNullString)
         End If
         ' End stops the process at once; FormClosed does not run, so cnvif.INI is not updated.
-        If FlInt Then
+        If wndHandle Then
             MsgBox("Spiritが起動している状態で、本プログラムで変換することはできません。", MsgBoxStyle.Critical, "M-Draf データコンバータ")
             End
         End If
@@ -1531,7 +1531,7 @@ SystemError:
         Dim Msg As String
         Dim Usr As Integer
         Dim srcFlPath As String
-        Dim strVer As String
+        Dim strExtType As String
         Dim i As Integer
 
         If KeyCode = System.Windows.Forms.Keys.Return Then 'Enterアクションの実行
@@ -1550,8 +1550,8 @@ SystemError:
                 srcFileList.Path = srcFlPath
                 srcDirPath.Text = srcFlPath
             Else
-                strVer = CheckExtType(srcFileName.Text)
-                If (strVer = "") Then
+                strExtType = CheckExtType(srcFileName.Text)
+                If (strExtType = "") Then
                     Usr = DispErrorMsg()
                 Else
                     Me.srcFileList.Pattern = srcFileName.Text
@@ -1561,13 +1561,13 @@ SystemError:
     End Sub
 
     Private Sub srcFileName_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles srcFileName.Leave
-        Dim strVer As String
+        Dim strExtType As String
         Dim Usr As Integer
-        strVer = CheckExtType(srcFileName.Text)
+        strExtType = CheckExtType(srcFileName.Text)
         If Me.cnvExit.Text = "終了(&E)" Then
             Exit Sub
         Else
-            If (strVer = "") Then
+            If (strExtType = "") Then
                 Usr = DispErrorMsg
             Else
                 Me.srcFileList.Pattern = srcFileName.Text

@@ -17,42 +17,42 @@ Friend Class Form3
 
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 		Dim fileName, dispMsg, svExtName As String
-		Dim msgStyle As Integer
+		Dim mRet As Integer
 		
 		If G_MODE = 2 Then
 			' Windows file names ignore case, so "A.DXF" and "a.dxf" count as the same name.
 			If StrConv(dstFile, VbStrConv.Uppercase) = StrConv(newFileName.Text, VbStrConv.Uppercase) Then
-				msgStyle = MsgBox("ファイル名が同一です。" & vbNullString, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
+				mRet = MsgBox("ファイル名が同一です。" & vbNullString, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 				Exit Sub
 			End If
 			' In overwrite mode the existence check looks in dstPath for the typed name with dstLayName added.
 			fileName = dstPath & newFileName.Text & dstLayName
 			If System.IO.File.Exists(fileName) Then
 				dispMsg = fileName & " は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"
-				msgStyle = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
+				mRet = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 				Exit Sub
 			End If
 			dstFile = newFileName.Text
 		Else
 			fileName = CheckExtType(newFileName.Text)
 			If fileName = "" Then
-				msgStyle = DispErrorMsg
+				mRet = DispErrorMsg
 				Exit Sub
 			End If
 			If StrConv(dstFile, VbStrConv.Uppercase) = StrConv(newFileName.Text, VbStrConv.Uppercase) Then
-				msgStyle = MsgBox("ファイル名が同一です。" & vbNullString, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
+				mRet = MsgBox("ファイル名が同一です。" & vbNullString, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 				Exit Sub
 			End If
 			' Only the last three characters are taken, e.g. "plan.dwg" gives "dwg".
 			svExtName = VB.Right(newFileName.Text, 3)
 			If StrConv(svExtName, VbStrConv.Uppercase) <> StrConv(cvExtName, VbStrConv.Uppercase) Then
-				msgStyle = DispErrorMsg
+				mRet = DispErrorMsg
 				Exit Sub
 			End If
 			On Error GoTo paramErr
 			If Dir(dstPath & newFileName.Text) <> "" Then
 				dispMsg = dstPath & newFileName.Text & " は存在します。" & vbCrLf & "変換先ファイル名を変更して下さい。"
-				msgStyle = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
+				mRet = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 				Exit Sub
 			End If
 			On Error GoTo paramErr
@@ -71,7 +71,7 @@ Friend Class Form3
 		Exit Sub
 paramErr: 
 		dispMsg = "ファイル名が正しくありません。"
-		msgStyle = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
+		mRet = MsgBox(dispMsg, MsgBoxStyle.Exclamation, "M-Draf データコンバータ")
 	End Sub
 	
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
